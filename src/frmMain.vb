@@ -147,7 +147,7 @@ Public Class frmMain
         Finally
             ' Only the image builder is released. The result stream handed back in DataStream
             ' stays in use for the burn.
-            If Not FSImage Is Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(FSImage)
+            If Not FSImage Is Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(FSImage) Then Runtime.InteropServices.Marshal.ReleaseComObject(FSImage)
         End Try
 
         Return True
@@ -703,7 +703,7 @@ CheckDisc:
                                     ' The handler is detached on every path, including the jumps
                                     ' back to CheckDisc, before the eraser is released.
                                     RemoveHandler CType(Eraser, DiscFormat2Erase_Event).Update, AddressOf Erase_Update
-                                    If Not Eraser Is Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(Eraser) : Eraser = Nothing
+                                    If Not Eraser Is Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(Eraser) Then Runtime.InteropServices.Marshal.ReleaseComObject(Eraser) : Eraser = Nothing
                                 End Try
                             End If
                         End If
@@ -802,11 +802,11 @@ CheckDisc:
             ' The image stream is fully released after the burn, so every burn has to build a
             ' fresh image through CreateISO.
             If Not g_BurnData.stmISO Is Nothing Then
-                Runtime.InteropServices.Marshal.FinalReleaseComObject(g_BurnData.stmISO)
+                If Runtime.InteropServices.Marshal.IsComObject(g_BurnData.stmISO) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(g_BurnData.stmISO)
                 g_BurnData.stmISO = Nothing
             End If
             If Not DiscFormatData Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(DiscFormatData)
+                If System.Runtime.InteropServices.Marshal.IsComObject(DiscFormatData) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(DiscFormatData)
                 DiscFormatData = Nothing
             End If
         End Try
@@ -888,7 +888,7 @@ CheckDisc:
                 Catch t As Exception
                     g_u64DiscSize = 0
                 Finally
-                    If Not DiscFormatData Is Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(DiscFormatData)
+                    If Not DiscFormatData Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(DiscFormatData) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(DiscFormatData)
                 End Try
                 Me.Invalidate()
                 Application.DoEvents()

@@ -5,6 +5,11 @@ Imports System.Runtime.InteropServices
 ''' being shown.
 ''' </summary>
 Public NotInheritable Class frmOneStep
+    Private Sub frmOneStep_ControlAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlAdded
+        ' Mono drops a page's window when the page leaves top level; this makes it anew after Show.
+        If TypeOf e.Control Is Form Then Me.BeginInvoke(New MethodInvoker(Sub() e.Control.Handle.ToString()))
+    End Sub
+
     Private Sub frmOneStep_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Me.Dispose()
     End Sub
@@ -98,7 +103,7 @@ Public NotInheritable Class frmOneStep
                 ' must not be used after this loop.
                 If frmWz2SelectDrv.cmbDrives.Items.Count > 1 Then
                     For i = 0 To frmWz2SelectDrv.cmbDrives.Items.Count - 1
-                        If i <> frmWz2SelectDrv.cmbDrives.SelectedIndex Then Marshal.ReleaseComObject(CType(frmWz2SelectDrv.cmbDrives.Items(i), IMAPI2.Interop.IDiscRecorder2))
+                        If i <> frmWz2SelectDrv.cmbDrives.SelectedIndex AndAlso Marshal.IsComObject(frmWz2SelectDrv.cmbDrives.Items(i)) Then Marshal.ReleaseComObject(CType(frmWz2SelectDrv.cmbDrives.Items(i), IMAPI2.Interop.IDiscRecorder2))
                     Next
                 End If
 

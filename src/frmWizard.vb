@@ -10,6 +10,11 @@ Public NotInheritable Class frmWizard
         frmWz1Welcome.Show(Me)
     End Sub
 
+    Private Sub frmWizard_ControlAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlAdded
+        ' Mono drops a page's window when the page leaves top level; this makes it anew after Show.
+        If TypeOf e.Control Is Form Then Me.BeginInvoke(New MethodInvoker(Sub() e.Control.Handle.ToString()))
+    End Sub
+
     Private Sub frmWizard_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Only the current page is disposed here, since each step disposes the page it leaves.
         Select Case Me.Tag
@@ -111,7 +116,7 @@ Public NotInheritable Class frmWizard
                 ' disposed next, so its released items aren't used again.
                 If frmWz2SelectDrv.cmbDrives.Items.Count > 1 Then
                     For i = 0 To frmWz2SelectDrv.cmbDrives.Items.Count - 1
-                        If i <> frmWz2SelectDrv.cmbDrives.SelectedIndex Then Marshal.ReleaseComObject(CType(frmWz2SelectDrv.cmbDrives.Items(i), IMAPI2.Interop.IDiscRecorder2))
+                        If i <> frmWz2SelectDrv.cmbDrives.SelectedIndex AndAlso Marshal.IsComObject(frmWz2SelectDrv.cmbDrives.Items(i)) Then Marshal.ReleaseComObject(CType(frmWz2SelectDrv.cmbDrives.Items(i), IMAPI2.Interop.IDiscRecorder2))
                     Next
                 End If
 

@@ -33,8 +33,6 @@ Public Class frmWz1Welcome
         LGB = Nothing
         R = Nothing
 
-        G.Dispose()
-        G = Nothing
     End Sub
 
     Private Sub chkNextTimeWizard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNextTimeWizard.Click

@@ -122,7 +122,7 @@ Module modFunctions
         Catch err As COMException
             MessageBox.Show(err.Message, String.Format("Error:{0} - Please install IMAPI2", err.ErrorCode), MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If Not pDiscMaster Is Nothing Then ReleaseComObject(pDiscMaster)
+            If Not pDiscMaster Is Nothing AndAlso IsComObject(pDiscMaster) Then ReleaseComObject(pDiscMaster)
         End Try
     End Sub
     Function ConvClose(ByVal iInt1 As Int32, ByVal iInt2 As Int32) As Int32
