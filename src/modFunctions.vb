@@ -554,7 +554,7 @@ DoFakeIcon:
         nd.NodeFiles = New NDFILES(0) {}
         nd.uCount = 0
         Node.Tag = nd
-        frmMain.tvwTreeView.Nodes.Remove(Node)
+        Node.Remove()
         g_u64ImageSize -= lSize
         frmMain.Invalidate()
 

@@ -2,6 +2,8 @@ Imports System.Collections.Concurrent
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
+Imports Xunit
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Runs the tests' bodies on one STA thread that owns every form, as the program's UI thread does,
@@ -33,7 +35,7 @@ Module UI
     End Sub
 
     ''' <summary>Runs body on the UI thread, failing after the time limit.</summary>
-    Sub Run(ByVal body As Action, Optional ByVal seconds As Integer = 60)
+    Sub Run(ByVal body As Action, Optional ByVal seconds As Integer = 30)
         Dim done As New ManualResetEventSlim, err As Exception = Nothing
         Work.Add(Sub()
                      Try
@@ -43,7 +45,20 @@ Module UI
                      End Try
                      done.Set()
                  End Sub)
-        If Not done.Wait(seconds * 1000) Then Throw New TimeoutException("The UI thread did not finish in " & seconds & " s.")
+        Dim h As Action(Of Form) = Nothing
+        If Not done.Wait(seconds * 1000) Then
+            ' Closes the dialogs left open, so that the next test finds the UI thread free.
+            While Handlers.TryDequeue(h)
+            End While
+            Do Until done.Wait(500)
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If f.Modal Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                Next
+            Loop
+            Throw New TimeoutException("The UI thread did not finish in " & seconds & " s.")
+        End If
+        While Handlers.TryDequeue(h)
+        End While
         If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
     End Sub
 
@@ -73,6 +88,79 @@ Module UI
             Thread.Sleep(10)
         Loop
         Return True
+    End Function
+
+    Public StartState As String
+
+    ''' <summary>The program's main window, shown once as the program shows it; the wizard that opens with it is closed.</summary>
+    Function Main() As fDVDb.frmMain
+        Dim m As fDVDb.frmMain = fDVDb.My.MyProject.Forms.frmMain
+        If Not m.Visible Then
+            OnDialog(Sub(f)
+                         StartState &= "|" & f.Name
+                         Press(f, "Close")
+                     End Sub)
+            m.Show()
+            WaitFor(Function() StartState IsNot Nothing, 10)
+            StartState = String.Join("|", m.Text, m.tvwTreeView.Nodes(0).Text, m.sstLabel.Text, m.lblRecorder.Text, m.lblCurDisc.Text) & StartState
+        End If
+        Return m
+    End Function
+
+    ''' <summary>A new job with one stand-in recorder, dvd, whose drive.txt takes the lines given.</summary>
+    Function Fresh(ByVal ParamArray drive As String()) As fDVDb.frmMain
+        Dim m As fDVDb.frmMain = Main()
+        If Directory.Exists(Recorders) Then Directory.Delete(Recorders, True)
+        MakeDrive("dvd", drive)
+        Answer("Yes")
+        m.tsbNewJob.PerformClick()
+        fDVDb.g_uiNOCs = 1 : fDVDb.g_intWriteSpeed = 0 : fDVDb.g_bolEraseRW = False : fDVDb.g_bolFastErase = True : fDVDb.g_bolVerify = False
+        m.chkEjectDisc.Checked = True : m.chkShutdownPC.Checked = False
+        Dim s As String = Nothing
+        While Messages.TryDequeue(s)
+        End While
+        Return m
+    End Function
+
+    Sub MakeDrive(ByVal name As String, ByVal ParamArray lines As String())
+        Directory.CreateDirectory(Path.Combine(Recorders, name))
+        File.WriteAllLines(Path.Combine(Recorders, name, "drive.txt"), {"vendor=Stand-in", "product=" & name, "media=DVDPLUSRW", "sectors=2000", "used=0"}.Concat(lines))
+    End Sub
+
+    ''' <summary>Takes the first recorder through the toolbar's Drive dialog.</summary>
+    Sub SelectDrive(ByVal m As fDVDb.frmMain)
+        Answer("OK")
+        m.tsbSelDrive.PerformClick()
+    End Sub
+
+    ''' <summary>Files of the given sizes in a new folder under Temp; returns their paths.</summary>
+    Function MakeFiles(ByVal folder As String, ByVal ParamArray sizes As Integer()) As String()
+        Dim d As String = Path.Combine(Temp, folder)
+        Directory.CreateDirectory(d)
+        Dim paths As New List(Of String)
+        For i As Integer = 0 To sizes.Length - 1
+            paths.Add(Path.Combine(d, "file" & i & ".bin"))
+            File.WriteAllBytes(paths(i), Enumerable.Range(0, sizes(i)).Select(Function(b) CByte((b * 7 + i) Mod 251)).ToArray())
+        Next
+        Return paths.ToArray()
+    End Function
+
+    ''' <summary>Adds the files through the toolbar and its file dialog.</summary>
+    Sub AddFiles(ByVal m As fDVDb.frmMain, ByVal ParamArray files As String())
+        m.OpenFileDlg.InitialDirectory = Path.GetDirectoryName(files(0))
+        m.OpenFileDlg.FileName = String.Join(" ", files.Select(Function(f) """" & Path.GetFileName(f) & """"))
+        Answer("Open")
+        m.tsbAddFiles.PerformClick()
+    End Sub
+
+    ''' <summary>Burns through the Burn button and waits until the window is idle again.</summary>
+    Sub Burn(ByVal m As fDVDb.frmMain)
+        m.btnBurn.PerformClick()
+        Assert.True(WaitFor(Function() Not m.WorkerThread.IsBusy AndAlso m.lblProgress.Text = "Idle", 60))
+    End Sub
+
+    Function Said() As String
+        Return String.Join(vbLf, Messages)
     End Function
 
     Private Sub Watch()
