@@ -119,6 +119,6 @@ Public NotInheritable Class frmOneStep
         End Select
 
         ' Exit Select also reaches here, so the dialog closes after a rejected drive too.
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class

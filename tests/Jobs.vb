@@ -39,13 +39,13 @@ Public Class Jobs
     <Fact> Sub SelectDrive_ShowsTheRecorderAndTheDiscSpace()
         UI.Run(Sub()
                    Dim m = UI.Fresh("sectors=51200")
-                   Assert.False(m.mnuOpAddFiles.Enabled)
+                   Assert.False(m.tsbAddFiles.Enabled)
                    UI.SelectDrive(m)
                    Assert.Equal(Path.Combine(UI.Recorders, "dvd") & " [Stand-in, dvd]", m.lblRecorder.Text)
                    Assert.Equal(CULng(51200 * 2048), g_u64DiscSize)
                    m.Refresh()
                    Assert.Equal(String.Format("{0:0.0} MB of {1:0.0} MB ({2:0.0}%)", 0, 100, 0), m.lblCurDisc.Text)
-                   Assert.True(m.mnuOpAddFiles.Enabled AndAlso m.mnuOpAddFolder.Enabled)
+                   Assert.True(m.tsbAddFiles.Enabled AndAlso m.tsbAddFolder.Enabled)
                End Sub)
     End Sub
 
@@ -80,5 +80,34 @@ Public Class Jobs
                    Assert.Equal("Unknown Media Type: Maximum speed", seen(1))
                End Sub)
     End Sub
+
+    <Fact> Sub Burn_WritesTheLayoutAsAnIsoImageUnderTheLabel()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh("sectors=51200")
+                   UI.SelectDrive(m)
+                   Dim top = UI.MakeFiles("Photos", 70000)
+                   Dim trip = UI.MakeFiles(Path.Combine("Photos", "Trip"), 5000, 3000)
+                   UI.AddFolder(m, Path.GetDirectoryName(top(0)))
+                   UI.OnDialog(Sub(f)
+                                   Global.fDVDb.My.MyProject.Forms.frmWz5Params.txtDiscLabel.Text = "Holiday photos of 2026"
+                                   UI.Press(f, "OK")
+                               End Sub)
+                   m.tsbParameters.PerformClick()
+                   UI.Answer("OK")
+                   UI.Burn(m)
+                   Assert.Equal("Operation completed successfully.", UI.Said())
+                   Using iso = File.OpenRead(Path.Combine(UI.Recorders, "dvd", "disc-1.iso")), reader As New CDReader(iso, True)
+                       Assert.Equal("Holiday photos o", reader.VolumeLabel)
+                       Assert.Equal(top.Concat(trip).Select(AddressOf File.ReadAllBytes), {"Photos\file0.bin", "Photos\Trip\file0.bin", "Photos\Trip\file1.bin"}.Select(Function(f) ReadAll(reader, f)))
+                   End Using
+               End Sub)
+    End Sub
+
+    Private Shared Function ReadAll(ByVal reader As CDReader, ByVal name As String) As Byte()
+        Using s = reader.OpenFile(name, FileMode.Open), copy As New MemoryStream
+            s.CopyTo(copy)
+            Return copy.ToArray()
+        End Using
+    End Function
 
 End Class

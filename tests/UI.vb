@@ -153,6 +153,13 @@ Module UI
         m.tsbAddFiles.PerformClick()
     End Sub
 
+    ''' <summary>Adds the folder through the Operation menu and its folder dialog.</summary>
+    Sub AddFolder(ByVal m As fDVDb.frmMain, ByVal folder As String)
+        m.OpenFolderDlg.SelectedPath = folder
+        Answer("OK")
+        m.mnuOpAddFolder.PerformClick()
+    End Sub
+
     ''' <summary>Burns through the Burn button and waits until the window is idle again.</summary>
     Sub Burn(ByVal m As fDVDb.frmMain)
         m.btnBurn.PerformClick()
