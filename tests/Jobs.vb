@@ -81,6 +81,169 @@ Public Class Jobs
                End Sub)
     End Sub
 
+    <Fact> Sub Wizard_LeadsThroughThePagesAndChecksTheDrive()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh("used=10")
+                   Dim drive = Path.Combine(UI.Recorders, "dvd")
+                   Directory.Move(drive, Path.Combine(UI.Temp, "dvd.out"))
+                   Dim pages As New List(Of String)
+                   UI.OnDialog(Sub(f)
+                                   Dim w = DirectCast(f, frmWizard)
+                                   Dim [next] = Sub()
+                                                    w.btnNext.PerformClick()
+                                                    pages.Add(CType(w.Tag, WZ_CHILD_FORM).ToString())
+                                                End Sub
+                                   [next]()
+                                   UI.Answer("OK") : [next]()
+                                   Directory.Move(Path.Combine(UI.Temp, "dvd.out"), drive)
+                                   Global.fDVDb.My.MyProject.Forms.frmWz2SelectDrv.btnRefresh.PerformClick()
+                                   UI.Answer("OK") : [next]()
+                                   g_bolEraseRW = True
+                                   [next]() : [next]() : [next]()
+                                   w.btnPrev.PerformClick() : pages.Add(CType(w.Tag, WZ_CHILD_FORM).ToString())
+                                   UI.Press(w, "Close")
+                               End Sub)
+                   m.tsbStartWizard.PerformClick()
+                   Assert.True(UI.WaitFor(Function() pages.Count = 7 AndAlso Not Application.OpenForms.OfType(Of frmWizard).Any()))
+                   Assert.Equal("WCF_SELDRIVE WCF_SELDRIVE WCF_SELDRIVE WCF_ADDFILES WCF_PARAMS WCF_FINISH WCF_PARAMS", String.Join(" ", pages))
+                   Assert.Equal("You have to select an optical recorder first." & vbLf & "The currently inserted media is not empty, and you chose not to erase used discs." & vbCrLf & "Please, insert an empty one.", UI.Said())
+                   Assert.True(m.tsbAddFiles.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact> Sub AddFiles_ListsTheirSizesAndWarnsOfDuplicatesAndAFullDisc()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh("sectors=1000")
+                   UI.SelectDrive(m)
+                   Dim files = UI.MakeFiles("addfiles", 1000, 3000, 1500000, 3000000)
+                   UI.AddFiles(m, {files(0), files(1)})
+                   UI.AddFiles(m, {files(0)}, "OK")
+                   UI.AddFiles(m, {files(3)}, "OK")
+                   Assert.Equal("The file is already added." & vbLf & "There is not enough space in the disc to add the file.", UI.Said())
+                   Assert.Equal({"file0.bin 1000 Bytes", "file1.bin " & String.Format("{0:0.0} KB", 3000 / 1024)}, m.lvwListView.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text))
+               End Sub)
+    End Sub
+
+    <Fact> Sub AddingStopsOnTheBusyWindowKeepingWhatWasAdded()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh()
+                   UI.SelectDrive(m)
+                   Dim files = UI.MakeFiles("stopfiles", 1, 2, 3)
+                   UI.WhenText(m.sstLabel, Function(t) t.StartsWith("Adding file:"), Sub() Global.fDVDb.My.MyProject.Forms.frmBusy.btnStop.PerformClick(), 2)
+                   UI.AddFiles(m, files)
+                   Assert.Equal(2, m.lvwListView.Items.Count)
+                   UI.MakeFiles(Path.Combine("stopfolder", "sub"), 4)
+                   Dim folder = Path.GetDirectoryName(UI.MakeFiles("stopfolder", 5, 5, 5)(0))
+                   UI.WhenText(m.sstLabel, Function(t) t.StartsWith("Adding file:"), Sub() Global.fDVDb.My.MyProject.Forms.frmBusy.btnStop.PerformClick())
+                   UI.AddFolder(m, folder)
+                   Assert.Equal(CType(Root(m).Nodes(0).Tag, NODEDATA).uCount, 1UI)
+                   Assert.Equal(0, Root(m).Nodes(0).Nodes.Count)
+                   Assert.Equal(1UL + 2UL + 5UL, g_u64ImageSize)
+               End Sub)
+    End Sub
+
+    <Fact> Sub AddFolder_AddsItsTreeAndWarnsOfADuplicate()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh()
+                   UI.SelectDrive(m)
+                   UI.MakeFiles(Path.Combine("Music", "Live", "Encore"), 30)
+                   Dim folder = Path.GetDirectoryName(UI.MakeFiles("Music", 10, 20)(0))
+                   UI.AddFolder(m, folder)
+                   UI.AddFolder(m, folder, "OK")
+                   Assert.Equal("The folder is already added.", UI.Said())
+                   Assert.Equal(4, m.tvwTreeView.GetNodeCount(True))
+                   Assert.Equal("Encore", Root(m).Nodes(0).Nodes(0).Nodes(0).Text)
+                   Assert.Equal(60UL, g_u64ImageSize)
+               End Sub)
+    End Sub
+
+    <Fact> Sub Folders_NewRenameAndRemove()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh()
+                   UI.SelectDrive(m)
+                   UI.AddFolder(m, Path.GetDirectoryName(UI.MakeFiles("Docs", 100, 200)(0)))
+                   For i As Integer = 1 To 2
+                       m.tvwTreeView.SelectedNode = Root(m)
+                       m.mnuTV_NewFolder.PerformClick()
+                       m.tvwTreeView.SelectedNode.EndEdit(True)
+                   Next
+                   Assert.Equal({"Docs", "New Folder", "New Folder (2)"}, Root(m).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                   Assert.True(LabelEdit(m, "OnBeforeLabelEdit", Root(m), Nothing).CancelEdit)
+                   Assert.True(LabelEdit(m, "OnAfterLabelEdit", Root(m).Nodes(1), "").CancelEdit)
+                   Assert.False(LabelEdit(m, "OnAfterLabelEdit", Root(m).Nodes(1), "Letters").CancelEdit)
+                   m.tvwTreeView.SelectedNode = Root(m).Nodes(0)
+                   m.mnuTV_Remove.PerformClick()
+                   Assert.Equal(0UL, g_u64ImageSize)
+                   Assert.Equal(2, Root(m).Nodes.Count)
+               End Sub)
+    End Sub
+
+    Private Shared Function LabelEdit(ByVal m As frmMain, ByVal handler As String, ByVal node As TreeNode, ByVal label As String) As NodeLabelEditEventArgs
+        Dim e As New NodeLabelEditEventArgs(node, label)
+        GetType(TreeView).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m.tvwTreeView, {e})
+        Return e
+    End Function
+
+    Private Shared Function Root(ByVal m As frmMain) As TreeNode
+        Return DirectCast(m.tvwTreeView.Tag, TreeNode)
+    End Function
+
+    <Fact> Sub Files_RemoveRemoveAllAndTheToolbarsRemoveOnTheFocusedView()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh()
+                   UI.SelectDrive(m)
+                   UI.AddFolder(m, Path.GetDirectoryName(UI.MakeFiles("Sub", 1000)(0)))
+                   m.tvwTreeView.SelectedNode = Root(m)
+                   UI.AddFiles(m, UI.MakeFiles("files", 1, 2, 4))
+                   m.lvwListView.Items(1).Selected = True
+                   m.mnuLV_Remove.PerformClick()
+                   Assert.Equal(1005UL, g_u64ImageSize)
+                   m.Activate() : m.tvwTreeView.SelectedNode = Root(m).Nodes(0) : m.tvwTreeView.Focus()
+                   Assert.True(m.tvwTreeView.Focused)
+                   m.tsbRemoveItem.PerformClick()
+                   Assert.Equal(5UL, g_u64ImageSize)
+                   m.tvwTreeView.SelectedNode = Root(m)
+                   m.mnuLV_RemoveAll.PerformClick()
+                   Assert.Equal(0UL, g_u64ImageSize)
+                   Assert.Equal(0, m.lvwListView.Items.Count)
+               End Sub)
+    End Sub
+
+    <Fact> Sub NewJob_ClearsTheLayoutAndResetsTheDriveAndUdf()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh()
+                   UI.SelectDrive(m)
+                   UI.AddFolder(m, Path.GetDirectoryName(UI.MakeFiles("newjob", 10)(0)))
+                   Root(m).Text = "Old" : g_bolUDF = True
+                   UI.Answer("No")
+                   m.mnuOpNewJob.PerformClick()
+                   Assert.Equal(2, m.tvwTreeView.GetNodeCount(True))
+                   UI.Answer("Yes")
+                   m.mnuOpNewJob.PerformClick()
+                   Assert.Equal(Today() & " 1 0 False", String.Join(" ", Root(m).Text, m.tvwTreeView.GetNodeCount(True), g_u64ImageSize, g_bolUDF))
+                   Assert.Null(g_DiscRecorder)
+               End Sub)
+    End Sub
+
+    <Fact> Sub Parameters_SetTheLabelFromDefaultAndTheUdfChoice()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh()
+                   Root(m).Text = "Old"
+                   Dim shown As String = Nothing
+                   UI.OnDialog(Sub(f)
+                                   Dim page = Global.fDVDb.My.MyProject.Forms.frmWz5Params
+                                   shown = page.txtDiscLabel.Text
+                                   page.btnDefault.PerformClick()
+                                   page.chkUDF.Checked = True
+                                   UI.Press(f, "OK")
+                               End Sub)
+                   m.mnuOpEditParams.PerformClick()
+                   Assert.Equal("Old", shown)
+                   Assert.Equal(Today(), Root(m).Text)
+                   Assert.True(g_bolUDF)
+               End Sub)
+    End Sub
+
     <Fact> Sub Burn_WritesTheLayoutAsAnIsoImageUnderTheLabel()
         UI.Run(Sub()
                    Dim m = UI.Fresh("sectors=51200")
@@ -93,15 +256,115 @@ Public Class Jobs
                                    UI.Press(f, "OK")
                                End Sub)
                    m.tsbParameters.PerformClick()
+                   m.chkShutdownPC.Checked = True
                    UI.Answer("OK")
                    UI.Burn(m)
                    Assert.Equal("Operation completed successfully.", UI.Said())
+                   Assert.Equal("shutdown -s", File.ReadAllText(Path.Combine(UI.Recorders, "requests.log")).Trim())
                    Using iso = File.OpenRead(Path.Combine(UI.Recorders, "dvd", "disc-1.iso")), reader As New CDReader(iso, True)
                        Assert.Equal("Holiday photos o", reader.VolumeLabel)
                        Assert.Equal(top.Concat(trip).Select(AddressOf File.ReadAllBytes), {"Photos\file0.bin", "Photos\Trip\file0.bin", "Photos\Trip\file1.bin"}.Select(Function(f) ReadAll(reader, f)))
                    End Using
                End Sub)
     End Sub
+
+    <Fact> Sub Burn_TwoCopiesOnAnErasedRwDiscAtTheChosenSpeed()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh("used=10")
+                   g_bolEraseRW = True : g_uiNOCs = 2 : g_bolVerify = True : g_intWriteSpeed = 4 * 680
+                   UI.SelectDrive(m)
+                   UI.AddFiles(m, UI.MakeFiles("copies", 30000))
+                   UI.Answer("OK") : UI.Answer("OK")
+                   UI.Burn(m)
+                   Assert.Equal("Please, insert a new disc to burn the next copy and then press ""OK"" to continue." & vbLf & "Operation completed successfully.", UI.Said())
+                   Dim disc = Path.Combine(UI.Recorders, "dvd")
+                   Assert.Equal(File.ReadAllBytes(Path.Combine(disc, "disc-1.iso")), File.ReadAllBytes(Path.Combine(disc, "disc-2.iso")))
+                   Assert.Contains("speed=2720", File.ReadAllLines(Path.Combine(disc, "drive.txt")))
+               End Sub)
+    End Sub
+
+    <Fact> Sub Burn_ErrorsEndInTheirMessageAndLeaveTheWindowIdle()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh("sectors=51200")
+                   UI.SelectDrive(m)
+                   Dim files = UI.MakeFiles("errors", 100000, 10)
+                   UI.AddFiles(m, files)
+                   Assert.Equal("There is no disc in the drive." & vbNewLine & "Please insert a disc and retry", BurnWith(m, "media=", "OK"))
+                   Assert.Equal("The disc in the drive is not empty and can not be erased." & vbNewLine & "Please replace it by another empty or erasable (RW type) one." & vbLf & "Error Burning Disc!", BurnWith(m, "media=DVDPLUSR" & vbLf & "used=10", "Cancel", "OK"))
+                   Assert.Equal("The disc in the drive is not empty." & vbNewLine & "Please replace it by another empty one, or choose to erase RW discs in drive options." & vbLf & "Error Burning Disc!", BurnWith(m, "media=DVDPLUSRW" & vbLf & "used=10", "Cancel", "OK"))
+                   Assert.Equal("The capacity of the inserted disc is smaller than the total size of the selected files and folders." & vbNewLine & "Please, insert another disc with larger capacity." & vbLf & "Error Burning Disc!", BurnWith(m, "sectors=20", "Cancel", "OK"))
+                   File.Delete(files(1))
+                   Assert.Equal("Error occurred during reading files.", BurnWith(m, "sectors=51200", "OK"))
+                   Assert.False(File.Exists(Path.Combine(UI.Recorders, "dvd", "disc-1.iso")))
+               End Sub)
+    End Sub
+
+    <Fact> Sub StopWhileTheImageIsPrepared_EndsTheBurn()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh()
+                   UI.SelectDrive(m)
+                   UI.AddFiles(m, UI.MakeFiles("stopburn", 10, 20, 30))
+                   UI.WhenText(m.lblProgress, Function(t) t.StartsWith("Adding file:"), Sub() m.btnStop.PerformClick())
+                   UI.Burn(m)
+                   Assert.Equal("", UI.Said())
+                   Assert.False(File.Exists(Path.Combine(UI.Recorders, "dvd", "disc-1.iso")))
+                   Assert.True(m.btnBurn.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact> Sub Exit_WhileBurningAsksFirstAndNoKeepsTheWindow()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh()
+                   UI.SelectDrive(m)
+                   UI.AddFiles(m, UI.MakeFiles("exit", 10))
+                   ' Holds the burn after the program's own work, so that the exit comes while it runs.
+                   Dim gate As New Threading.ManualResetEventSlim
+                   Dim hold As ComponentModel.DoWorkEventHandler = Sub(sender, e) gate.Wait(10000)
+                   AddHandler m.WorkerThread.DoWork, hold
+                   Dim defaultButton As String = Nothing
+                   UI.OnDialog(Sub(f)
+                                   defaultButton = f.ActiveControl.Text
+                                   UI.Press(f, "No")
+                               End Sub)
+                   UI.Answer("OK")
+                   m.btnBurn.PerformClick()
+                   m.mnuFileExit.PerformClick()
+                   gate.Set()
+                   Assert.True(UI.WaitFor(Function() m.lblProgress.Text = "Idle"))
+                   RemoveHandler m.WorkerThread.DoWork, hold
+                   Assert.Equal("Exiting now may result in a corrupt DVD." & vbNewLine & vbNewLine & "Are you sure you want to exit?" & vbLf & "Operation completed successfully.", UI.Said())
+                   Assert.Equal("No", defaultButton)
+                   Assert.True(m.Visible)
+               End Sub)
+    End Sub
+
+    <Fact> Sub About_ShowsTheNameVersionAndCopyright()
+        UI.Run(Sub()
+                   Dim m = UI.Main()
+                   Dim shown As String = Nothing
+                   UI.OnDialog(Sub(f)
+                                   Dim a = DirectCast(f, frmAbout)
+                                   shown = String.Join("|", a.Text, a.lblTitle.Text, a.lblVersion.Text, a.lblCopyright.Text)
+                                   UI.Press(f, "OK")
+                               End Sub)
+                   m.mnuAbout.PerformClick()
+                   Assert.Equal("About Free DVD Burner|Free DVD Burner|Version 1.0.0.0|Copyright © The fDVDb developers", shown)
+                   Assert.False(Application.OpenForms.OfType(Of frmAbout).Any())
+               End Sub)
+    End Sub
+
+    ''' <summary>Burns after adding line to the disc's drive.txt, answering the dialogs in turn; returns the messages.</summary>
+    Private Shared Function BurnWith(ByVal m As frmMain, ByVal line As String, ByVal ParamArray answers As String()) As String
+        File.AppendAllText(Path.Combine(UI.Recorders, "dvd", "drive.txt"), line & vbLf)
+        Dim s As String = Nothing
+        While UI.Messages.TryDequeue(s)
+        End While
+        For Each a In answers
+            UI.Answer(a)
+        Next
+        UI.Burn(m)
+        Return UI.Said()
+    End Function
 
     Private Shared Function ReadAll(ByVal reader As CDReader, ByVal name As String) As Byte()
         Using s = reader.OpenFile(name, FileMode.Open), copy As New MemoryStream

@@ -13,7 +13,7 @@ Imports Xunit
 Module UI
     Private ReadOnly Work As New BlockingCollection(Of Action)
     Private ReadOnly Handlers As New ConcurrentQueue(Of Action(Of Form))
-    Private ReadOnly Handled As New HashSet(Of Form)
+    Private ReadOnly Handled As New ConcurrentDictionary(Of Form, Boolean)
     ''' <summary>The messages of the message boxes that were answered, in order.</summary>
     Public ReadOnly Messages As New ConcurrentQueue(Of String)
     Public Recorders, Temp As String
@@ -22,6 +22,8 @@ Module UI
         Temp = Path.Combine(Path.GetTempPath(), "fdvdb-tests-" & Guid.NewGuid().ToString("N"))
         Recorders = Path.Combine(Temp, "recorders")
         Environment.SetEnvironmentVariable("FDVDB_RECORDERS", Recorders)
+        Dim stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "bin"))
+        Environment.SetEnvironmentVariable("PATH", stubs & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
         Dim ui As New Thread(Sub()
                                  For Each a As Action In Work.GetConsumingEnumerable()
                                      a()
@@ -145,18 +147,24 @@ Module UI
         Return paths.ToArray()
     End Function
 
-    ''' <summary>Adds the files through the toolbar and its file dialog.</summary>
-    Sub AddFiles(ByVal m As fDVDb.frmMain, ByVal ParamArray files As String())
+    ''' <summary>Adds the files through the toolbar and its file dialog, then answers the dialogs that follow in turn.</summary>
+    Sub AddFiles(ByVal m As fDVDb.frmMain, ByVal files As String(), ByVal ParamArray answers As String())
         m.OpenFileDlg.InitialDirectory = Path.GetDirectoryName(files(0))
         m.OpenFileDlg.FileName = String.Join(" ", files.Select(Function(f) """" & Path.GetFileName(f) & """"))
         Answer("Open")
+        For Each a As String In answers
+            Answer(a)
+        Next
         m.tsbAddFiles.PerformClick()
     End Sub
 
-    ''' <summary>Adds the folder through the Operation menu and its folder dialog.</summary>
-    Sub AddFolder(ByVal m As fDVDb.frmMain, ByVal folder As String)
+    ''' <summary>Adds the folder through the Operation menu and its folder dialog, then answers the dialogs that follow in turn.</summary>
+    Sub AddFolder(ByVal m As fDVDb.frmMain, ByVal folder As String, ByVal ParamArray answers As String())
         m.OpenFolderDlg.SelectedPath = folder
         Answer("OK")
+        For Each a As String In answers
+            Answer(a)
+        Next
         m.mnuOpAddFolder.PerformClick()
     End Sub
 
@@ -164,6 +172,20 @@ Module UI
     Sub Burn(ByVal m As fDVDb.frmMain)
         m.btnBurn.PerformClick()
         Assert.True(WaitFor(Function() Not m.WorkerThread.IsBusy AndAlso m.lblProgress.Text = "Idle", 60))
+    End Sub
+
+    ''' <summary>Runs action once, when the text of source (a control or a tool strip item) has met the condition for the nth time.</summary>
+    Sub WhenText(ByVal source As ComponentModel.Component, ByVal condition As Func(Of String, Boolean), ByVal action As Action, Optional ByVal nth As Integer = 1)
+        Dim changed As EventInfo = source.GetType().GetEvent("TextChanged")
+        Dim handler As EventHandler = Nothing
+        handler = Sub(sender, e)
+                      If Not condition(CStr(CallByName(source, "Text", CallType.Get))) Then Return
+                      nth -= 1
+                      If nth > 0 Then Return
+                      changed.RemoveEventHandler(source, handler)
+                      action()
+                  End Sub
+        changed.AddEventHandler(source, handler)
     End Sub
 
     Function Said() As String
@@ -184,8 +206,9 @@ Module UI
                 Continue Do
             End Try
             For Each f As Form In forms
-                If Handled.Contains(f) OrElse Not f.Visible OrElse Not f.Modal OrElse Not f.IsHandleCreated Then Continue For
-                Handled.Add(f)
+                If Handled.ContainsKey(f) OrElse Not f.Visible OrElse Not f.Modal OrElse Not f.IsHandleCreated Then Continue For
+                ' Mono shows a dialog again as the same form, to be answered anew.
+                If Handled.TryAdd(f, True) Then AddHandler f.VisibleChanged, Sub() If Not f.Visible Then Handled.TryRemove(f, Nothing)
                 Handlers.TryDequeue(handler)
                 Dim field As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                 If field IsNot Nothing Then Messages.Enqueue(CStr(field.GetValue(f)))
