@@ -165,7 +165,7 @@ Partial Class frmDrvOptions
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "Drive options"
+        Me.Text = "Free DVD Burner"
         CType(Me.nudCopies, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()

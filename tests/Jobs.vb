@@ -184,10 +184,6 @@ Public Class Jobs
         Return e
     End Function
 
-    Private Shared Function Root(ByVal m As frmMain) As TreeNode
-        Return DirectCast(m.tvwTreeView.Tag, TreeNode)
-    End Function
-
     <Fact> Sub Files_RemoveRemoveAllAndTheToolbarsRemoveOnTheFocusedView()
         UI.Run(Sub()
                    Dim m = UI.Fresh()

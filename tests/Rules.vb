@@ -6,10 +6,6 @@ Imports IMAPI2.Interop
 ''' <summary>The rules that the jobs rest on, through modFunctions as the forms call it.</summary>
 Public Class Rules
 
-    Private Shared Function Root(ByVal m As frmMain) As TreeNode
-        Return DirectCast(m.tvwTreeView.Tag, TreeNode)
-    End Function
-
     <Fact> Sub FS_AddFile_SkipsDuplicatesAndRefusesWhatDoesNotFit()
         UI.Run(Sub()
                    Dim m = UI.Fresh()

@@ -124,6 +124,11 @@ Module UI
         Return m
     End Function
 
+    ''' <summary>The layout's root node, which the tree view's Tag holds.</summary>
+    Function Root(ByVal m As fDVDb.frmMain) As TreeNode
+        Return DirectCast(m.tvwTreeView.Tag, TreeNode)
+    End Function
+
     Sub MakeDrive(ByVal name As String, ByVal ParamArray lines As String())
         Directory.CreateDirectory(Path.Combine(Recorders, name))
         File.WriteAllLines(Path.Combine(Recorders, name, "drive.txt"), {"vendor=Stand-in", "product=" & name, "media=DVDPLUSRW", "sectors=2000", "used=0"}.Concat(lines))
