@@ -22,7 +22,7 @@ Module UI
         Temp = Path.Combine(Path.GetTempPath(), "fdvdb-tests-" & Guid.NewGuid().ToString("N"))
         Recorders = Path.Combine(Temp, "recorders")
         Environment.SetEnvironmentVariable("FDVDB_RECORDERS", Recorders)
-        Dim stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "bin"))
+        Dim stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "commands"))
         Environment.SetEnvironmentVariable("PATH", stubs & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
         Dim ui As New Thread(Sub()
                                  For Each a As Action In Work.GetConsumingEnumerable()
