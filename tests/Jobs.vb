@@ -136,7 +136,7 @@ Public Class Jobs
                    Dim folder = Path.GetDirectoryName(UI.MakeFiles("stopfolder", 5, 5, 5)(0))
                    UI.WhenText(m.sstLabel, Function(t) t.StartsWith("Adding file:"), Sub() m.BeginInvoke(New MethodInvoker(AddressOf Global.fDVDb.My.MyProject.Forms.frmBusy.btnStop.PerformClick)))
                    UI.AddFolder(m, folder)
-                   Assert.Equal(CType(Root(m).Nodes(0).Tag, NODEDATA).uCount, 1UI)
+                   Assert.Equal(1UI, CType(Root(m).Nodes(0).Tag, NODEDATA).uCount)
                    Assert.Equal(0, Root(m).Nodes(0).Nodes.Count)
                    Assert.Equal(1UL + 2UL + 5UL, g_u64ImageSize)
                End Sub)
