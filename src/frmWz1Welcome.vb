@@ -32,7 +32,6 @@ Public Class frmWz1Welcome
         LGB.Dispose()
         LGB = Nothing
         R = Nothing
-
     End Sub
 
     Private Sub chkNextTimeWizard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNextTimeWizard.Click

@@ -93,7 +93,6 @@ Namespace IMAPI2.Interop
 
         Public ReadOnly Property CurrentMediaStatus As IMAPI_FORMAT2_DATA_MEDIA_STATE Implements IDiscFormat2Data.CurrentMediaStatus
             Get
-                Drive.Media()
                 Return If(MediaPhysicallyBlank, IMAPI_FORMAT2_DATA_MEDIA_STATE.IMAPI_FORMAT2_DATA_MEDIA_STATE_BLANK, IMAPI_FORMAT2_DATA_MEDIA_STATE.IMAPI_FORMAT2_DATA_MEDIA_STATE_APPENDABLE)
             End Get
         End Property
@@ -106,8 +105,7 @@ Namespace IMAPI2.Interop
 
         Public ReadOnly Property MediaPhysicallyBlank As Boolean Implements IDiscFormat2Data.MediaPhysicallyBlank
             Get
-                Drive.Media()
-                Return CLng(Drive.State("used")) = 0
+                Return CLng(Drive.Disc()("used")) = 0
             End Get
         End Property
 
@@ -119,8 +117,8 @@ Namespace IMAPI2.Interop
 
         Public ReadOnly Property FreeSectorsOnMedia As Integer Implements IDiscFormat2Data.FreeSectorsOnMedia
             Get
-                Drive.Media()
-                Return CInt(Drive.State("sectors")) - CInt(Drive.State("used"))
+                Dim s As Dictionary(Of String, String) = Drive.Disc()
+                Return CInt(s("sectors")) - CInt(s("used"))
             End Get
         End Property
 
@@ -164,8 +162,8 @@ Namespace IMAPI2.Interop
         ''' level is full. The disc is no longer blank afterwards.
         ''' </summary>
         Public Sub Write(ByVal data As IStream) Implements IDiscFormat2Data.Write
-            Dim s As Dictionary(Of String, String) = Drive.State()
-            Dim media As IMAPI_MEDIA_PHYSICAL_TYPE = Drive.Media()
+            Dim s As Dictionary(Of String, String) = Drive.Disc()
+            Dim media As IMAPI_MEDIA_PHYSICAL_TYPE = MsftDiscRecorder2Class.MediaType(s)
             Dim stat As ComTypes.STATSTG = Nothing
             m_Cancel = False
             data.Stat(stat, 1)
@@ -250,7 +248,8 @@ Namespace IMAPI2.Interop
         ''' <summary>Empties a rewritable disc; a full erase reports more steps than a quick one.</summary>
         Public Sub EraseMedia() Implements MsftDiscFormat2Erase.EraseMedia
             Dim drive As MsftDiscRecorder2Class = DirectCast(Recorder, MsftDiscRecorder2Class)
-            Select Case drive.Media()
+            Dim s As Dictionary(Of String, String) = drive.Disc()
+            Select Case MsftDiscRecorder2Class.MediaType(s)
                 Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_CDRW, IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDDASHRW, IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDPLUSRW,
                      IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDPLUSRW_DUALLAYER, IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDRAM, IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_HDDVDRAM,
                      IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_BDRE
@@ -262,7 +261,6 @@ Namespace IMAPI2.Interop
                 RaiseEvent Update(Me, elapsed, total)
             Next
             File.Delete(drive.ImagePath)
-            Dim s As Dictionary(Of String, String) = drive.State()
             s("used") = "0"
             drive.SaveState(s)
         End Sub

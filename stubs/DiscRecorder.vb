@@ -120,11 +120,21 @@ Namespace IMAPI2.Interop
             File.WriteAllLines(Path.Combine(Folder, "drive.txt"), lines)
         End Sub
 
-        ''' <summary>The inserted disc's type; a COMException as IMAPI2's when the drive is empty.</summary>
+        ''' <summary>The drive's state with a disc in it; a COMException as IMAPI2's when the drive is empty.</summary>
+        Friend Function Disc() As Dictionary(Of String, String)
+            Dim s As Dictionary(Of String, String) = State()
+            If s("media") = "" Then Throw New COMException("There is no media in the device.", E_IMAPI_RECORDER_MEDIA_NO_MEDIA)
+            Return s
+        End Function
+
+        ''' <summary>The type of the disc that a state of Disc() holds.</summary>
+        Friend Shared Function MediaType(ByVal disc As Dictionary(Of String, String)) As IMAPI_MEDIA_PHYSICAL_TYPE
+            Return CType([Enum].Parse(GetType(IMAPI_MEDIA_PHYSICAL_TYPE), "IMAPI_MEDIA_TYPE_" & disc("media")), IMAPI_MEDIA_PHYSICAL_TYPE)
+        End Function
+
+        ''' <summary>The inserted disc's type.</summary>
         Friend Function Media() As IMAPI_MEDIA_PHYSICAL_TYPE
-            Dim m As String = State("media")
-            If m = "" Then Throw New COMException("There is no media in the device.", E_IMAPI_RECORDER_MEDIA_NO_MEDIA)
-            Return CType([Enum].Parse(GetType(IMAPI_MEDIA_PHYSICAL_TYPE), "IMAPI_MEDIA_TYPE_" & m), IMAPI_MEDIA_PHYSICAL_TYPE)
+            Return MediaType(Disc())
         End Function
     End Class
 End Namespace

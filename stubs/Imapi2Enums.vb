@@ -44,12 +44,10 @@ Namespace IMAPI2.Interop
 
     Public Enum IMAPI_BURN_VERIFICATION_LEVEL
         IMAPI_BURN_VERIFICATION_NONE = 0
-        IMAPI_BURN_VERIFICATION_QUICK = 1
         IMAPI_BURN_VERIFICATION_FULL = 2
     End Enum
 
     <Flags()> Public Enum FsiFileSystems
-        FsiFileSystemNone = 0
         FsiFileSystemISO9660 = 1
         FsiFileSystemJoliet = 2
         FsiFileSystemUDF = 4

@@ -8,7 +8,6 @@ Imports System.Runtime.InteropServices.ComTypes
 Namespace Shell32Stub
 
     Public Enum StgmConstants
-        STGM_READ = 0
         STGM_SHARE_DENY_WRITE = &H20
     End Enum
 
