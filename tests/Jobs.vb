@@ -270,7 +270,7 @@ Public Class Jobs
                    g_bolEraseRW = True : g_uiNOCs = 2 : g_bolVerify = True : g_intWriteSpeed = 4 * 680
                    UI.SelectDrive(m)
                    UI.AddFiles(m, UI.MakeFiles("copies", 30000))
-                   UI.Answer("OK") : UI.Answer("OK")
+                   UI.Answer("OK", "OK")
                    UI.Burn(m)
                    Assert.Equal("Please, insert a new disc to burn the next copy and then press ""OK"" to continue." & vbLf & "Operation completed successfully.", UI.Said())
                    Dim disc = Path.Combine(UI.Recorders, "dvd")
@@ -352,12 +352,8 @@ Public Class Jobs
     ''' <summary>Burns after adding line to the disc's drive.txt, answering the dialogs in turn; returns the messages.</summary>
     Private Shared Function BurnWith(ByVal m As frmMain, ByVal line As String, ByVal ParamArray answers As String()) As String
         File.AppendAllText(Path.Combine(UI.Recorders, "dvd", "drive.txt"), line & vbLf)
-        Dim s As String = Nothing
-        While UI.Messages.TryDequeue(s)
-        End While
-        For Each a In answers
-            UI.Answer(a)
-        Next
+        UI.ClearMessages()
+        UI.Answer(answers)
         UI.Burn(m)
         Return UI.Said()
     End Function

@@ -13,7 +13,7 @@ Public Class Rules
                    Dim sizeOK, capacityOK As Boolean
                    g_u64DiscSize = 0 : g_u64ImageSize = 734003200 - 150
                    FS_AddFile(Root(m), files(0), sizeOK, capacityOK)
-                   FS_AddFile(Root(m), files(0).ToUpper().Replace("RULES", "rules").Replace(".TMP", ".tmp"), sizeOK, capacityOK)
+                   FS_AddFile(Root(m), files(0).ToUpper(), sizeOK, capacityOK)
                    Assert.True(capacityOK)
                    FS_AddFile(Root(m), files(1), sizeOK, capacityOK)
                    Assert.False(capacityOK)

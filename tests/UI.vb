@@ -47,11 +47,12 @@ Module UI
                      End Try
                      done.Set()
                  End Sub)
+        Dim finished As Boolean = done.Wait(seconds * 1000)
         Dim h As Action(Of Form) = Nothing
-        If Not done.Wait(seconds * 1000) Then
+        While Handlers.TryDequeue(h)
+        End While
+        If Not finished Then
             ' Closes the dialogs left open, so that the next test finds the UI thread free.
-            While Handlers.TryDequeue(h)
-            End While
             Do Until done.Wait(500)
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                     If f.Modal Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
@@ -59,8 +60,6 @@ Module UI
             Loop
             Throw New TimeoutException("The UI thread did not finish in " & seconds & " s.")
         End If
-        While Handlers.TryDequeue(h)
-        End While
         If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
     End Sub
 
@@ -69,9 +68,11 @@ Module UI
         Handlers.Enqueue(handler)
     End Sub
 
-    ''' <summary>The next modal dialog that opens is answered with the button of that text.</summary>
-    Sub Answer(ByVal button As String)
-        OnDialog(Sub(f) Press(f, button))
+    ''' <summary>The next modal dialogs that open are answered in turn with the buttons of those texts.</summary>
+    Sub Answer(ByVal ParamArray buttons As String())
+        For Each button As String In buttons
+            OnDialog(Sub(f) Press(f, button))
+        Next
     End Sub
 
     Sub Press(ByVal f As Control, ByVal text As String)
@@ -113,14 +114,13 @@ Module UI
     Function Fresh(ByVal ParamArray drive As String()) As fDVDb.frmMain
         Dim m As fDVDb.frmMain = Main()
         If Directory.Exists(Recorders) Then Directory.Delete(Recorders, True)
-        MakeDrive("dvd", drive)
+        Directory.CreateDirectory(Path.Combine(Recorders, "dvd"))
+        File.WriteAllLines(Path.Combine(Recorders, "dvd", "drive.txt"), {"vendor=Stand-in", "product=dvd", "media=DVDPLUSRW", "sectors=2000", "used=0"}.Concat(drive))
         Answer("Yes")
         m.tsbNewJob.PerformClick()
         fDVDb.g_uiNOCs = 1 : fDVDb.g_intWriteSpeed = 0 : fDVDb.g_bolEraseRW = False : fDVDb.g_bolFastErase = True : fDVDb.g_bolVerify = False
         m.chkEjectDisc.Checked = True : m.chkShutdownPC.Checked = False
-        Dim s As String = Nothing
-        While Messages.TryDequeue(s)
-        End While
+        ClearMessages()
         Return m
     End Function
 
@@ -128,11 +128,6 @@ Module UI
     Function Root(ByVal m As fDVDb.frmMain) As TreeNode
         Return DirectCast(m.tvwTreeView.Tag, TreeNode)
     End Function
-
-    Sub MakeDrive(ByVal name As String, ByVal ParamArray lines As String())
-        Directory.CreateDirectory(Path.Combine(Recorders, name))
-        File.WriteAllLines(Path.Combine(Recorders, name, "drive.txt"), {"vendor=Stand-in", "product=" & name, "media=DVDPLUSRW", "sectors=2000", "used=0"}.Concat(lines))
-    End Sub
 
     ''' <summary>Takes the first recorder through the toolbar's Drive dialog.</summary>
     Sub SelectDrive(ByVal m As fDVDb.frmMain)
@@ -157,9 +152,7 @@ Module UI
         m.OpenFileDlg.InitialDirectory = Path.GetDirectoryName(files(0))
         m.OpenFileDlg.FileName = String.Join(" ", files.Select(Function(f) """" & Path.GetFileName(f) & """"))
         Answer("Open")
-        For Each a As String In answers
-            Answer(a)
-        Next
+        Answer(answers)
         m.tsbAddFiles.PerformClick()
     End Sub
 
@@ -167,9 +160,7 @@ Module UI
     Sub AddFolder(ByVal m As fDVDb.frmMain, ByVal folder As String, ByVal ParamArray answers As String())
         m.OpenFolderDlg.SelectedPath = folder
         Answer("OK")
-        For Each a As String In answers
-            Answer(a)
-        Next
+        Answer(answers)
         m.mnuOpAddFolder.PerformClick()
     End Sub
 
@@ -197,6 +188,20 @@ Module UI
         Return String.Join(vbLf, Messages)
     End Function
 
+    Sub ClearMessages()
+        Dim s As String = Nothing
+        While Messages.TryDequeue(s)
+        End While
+    End Sub
+
+    ''' <summary>Mono shows a dialog again as the same form, to be answered anew once it is hidden.</summary>
+    Private Sub Unhandle(ByVal sender As Object, ByVal e As EventArgs)
+        Dim f As Form = DirectCast(sender, Form)
+        If f.Visible Then Return
+        RemoveHandler f.VisibleChanged, AddressOf Unhandle
+        Handled.TryRemove(f, Nothing)
+    End Sub
+
     Private Sub Watch()
         Do
             Thread.Sleep(50)
@@ -212,8 +217,8 @@ Module UI
             End Try
             For Each f As Form In forms
                 If Handled.ContainsKey(f) OrElse Not f.Visible OrElse Not f.Modal OrElse Not f.IsHandleCreated Then Continue For
-                ' Mono shows a dialog again as the same form, to be answered anew.
-                If Handled.TryAdd(f, True) Then AddHandler f.VisibleChanged, Sub() If Not f.Visible Then Handled.TryRemove(f, Nothing)
+                Handled(f) = True
+                AddHandler f.VisibleChanged, AddressOf Unhandle
                 Handlers.TryDequeue(handler)
                 Dim field As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                 If field IsNot Nothing Then Messages.Enqueue(CStr(field.GetValue(f)))
