@@ -184,7 +184,8 @@ Namespace IMAPI2.Interop
                     ReadFully(data, sector)
                     disc.Write(sector, 0, 2048)
                     written += 1
-                    If written Mod 16 = 0 OrElse written = count Then Report(IMAPI_FORMAT2_DATA_WRITE_ACTION.IMAPI_FORMAT2_DATA_WRITE_ACTION_WRITING_DATA, 0, count, written)
+                    ' Like IMAPI2, a bounded number of reports whatever the size: one for each whole percent, and the last sector.
+                    If CLng(written) * 100 \ count <> CLng(written - 1) * 100 \ count OrElse written = count Then Report(IMAPI_FORMAT2_DATA_WRITE_ACTION.IMAPI_FORMAT2_DATA_WRITE_ACTION_WRITING_DATA, 0, count, written)
                 Loop
             End Using
             s("used") = CStr(count)

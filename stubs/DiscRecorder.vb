@@ -132,6 +132,15 @@ Namespace IMAPI2.Interop
             Return CType([Enum].Parse(GetType(IMAPI_MEDIA_PHYSICAL_TYPE), "IMAPI_MEDIA_TYPE_" & disc("media")), IMAPI_MEDIA_PHYSICAL_TYPE)
         End Function
 
+        ''' <summary>Two recorder objects of one folder are the same recorder.</summary>
+        Public Overrides Function Equals(ByVal obj As Object) As Boolean
+            Return TypeOf obj Is MsftDiscRecorder2Class AndAlso DirectCast(obj, MsftDiscRecorder2Class).Folder = Folder
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return (Folder & "").GetHashCode()
+        End Function
+
         ''' <summary>The inserted disc's type.</summary>
         Friend Function Media() As IMAPI_MEDIA_PHYSICAL_TYPE
             Return MediaType(Disc())

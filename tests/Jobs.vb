@@ -46,6 +46,16 @@ Public Class Jobs
                    m.Refresh()
                    Assert.Equal(String.Format("{0:0.0} MB of {1:0.0} MB ({2:0.0}%)", 0, 100, 0), m.lblCurDisc.Text)
                    Assert.True(m.tsbAddFiles.Enabled AndAlso m.tsbAddFolder.Enabled)
+                   ' Opened again, with another recorder listed before it, the dialog shows the chosen one.
+                   Directory.CreateDirectory(Path.Combine(UI.Recorders, "cd"))
+                   File.Copy(Path.Combine(UI.Recorders, "dvd", "drive.txt"), Path.Combine(UI.Recorders, "cd", "drive.txt"))
+                   Dim shown As String = Nothing
+                   UI.OnDialog(Sub(f)
+                                   shown = Global.fDVDb.My.MyProject.Forms.frmWz2SelectDrv.cmbDrives.Text
+                                   UI.Press(f, "Cancel")
+                               End Sub)
+                   m.tsbSelDrive.PerformClick()
+                   Assert.Equal(m.lblRecorder.Text, shown)
                End Sub)
     End Sub
 
@@ -242,10 +252,13 @@ Public Class Jobs
 
     <Fact> Sub Burn_WritesTheLayoutAsAnIsoImageUnderTheLabel()
         UI.Run(Sub()
-                   Dim m = UI.Fresh("sectors=51200")
+                   Dim m = UI.Fresh("sectors=60000")
                    UI.SelectDrive(m)
                    Dim top = UI.MakeFiles("Photos", 70000)
                    Dim trip = UI.MakeFiles(Path.Combine("Photos", "Trip"), 5000, 3000)
+                   Using big = File.Create(Path.Combine(UI.Temp, "Photos", "Big.bin"))
+                       big.SetLength(100L << 20)
+                   End Using
                    UI.AddFolder(m, Path.GetDirectoryName(top(0)))
                    UI.OnDialog(Sub(f)
                                    Global.fDVDb.My.MyProject.Forms.frmWz5Params.txtDiscLabel.Text = "Holiday photos of 2026"
@@ -259,6 +272,7 @@ Public Class Jobs
                    Assert.Equal("shutdown -s", File.ReadAllText(Path.Combine(UI.Recorders, "requests.log")).Trim())
                    Using iso = File.OpenRead(Path.Combine(UI.Recorders, "dvd", "disc-1.iso")), reader As New CDReader(iso, True)
                        Assert.Equal("Holiday photos o", reader.VolumeLabel)
+                       Assert.Equal(100L << 20, reader.GetFileLength("Photos\Big.bin"))
                        Assert.Equal(top.Concat(trip).Select(AddressOf File.ReadAllBytes), {"Photos\file0.bin", "Photos\Trip\file0.bin", "Photos\Trip\file1.bin"}.Select(Function(f) ReadAll(reader, f)))
                    End Using
                End Sub)
