@@ -363,6 +363,16 @@ Public Class Jobs
                End Sub)
     End Sub
 
+    <Fact> Sub WebPage_OpensTheAddressInTheBrowser()
+        UI.Run(Sub()
+                   Dim m = UI.Fresh()
+                   Dim log = Path.Combine(UI.Recorders, "requests.log")
+                   m.mnuWebPage.PerformClick()
+                   Assert.True(UI.WaitFor(Function() File.Exists(log) AndAlso File.ReadAllText(log) = "open http://www.discworks.example" & vbLf))
+                   Assert.True(m.Visible)
+               End Sub)
+    End Sub
+
     ''' <summary>Burns after adding line to the disc's drive.txt, answering the dialogs in turn; returns the messages.</summary>
     Private Shared Function BurnWith(ByVal m As frmMain, ByVal line As String, ByVal ParamArray answers As String()) As String
         File.AppendAllText(Path.Combine(UI.Recorders, "dvd", "drive.txt"), line & vbLf)
