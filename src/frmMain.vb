@@ -286,6 +286,9 @@ Public Class frmMain
         tvwTreeView.SelectedNode = tvwTreeView.Tag
         ' Runs after the defaults above so stored settings override them.
         LoadRegSettings()   'Load setting from registry
+        ' Autoscaling ran the Resize handler with the scaled size and then scaled the children
+        ' once more; laying them out again places them inside the window.
+        frmMain_Resize(Me, EventArgs.Empty)
     End Sub
 
     Private Sub frmMain_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint

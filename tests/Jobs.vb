@@ -12,8 +12,9 @@ Public Class Jobs
 
     <Fact> Sub Start_ShowsTheMainWindowThenTheWizard()
         UI.Run(Sub()
-                   UI.Main()
+                   Dim m = UI.Main()
                    Assert.Equal("Free DVD Burner|" & Today() & "|Ready|- Not selected yet -|- No disc -|frmWizard", UI.StartState)
+                   Assert.Empty(New Control() {m.btnStop, m.lblPercent, m.lvwListView}.Where(Function(c) Not m.ClientRectangle.Contains(c.Bounds)).Select(Function(c) c.Name))
                End Sub)
     End Sub
 
