@@ -323,7 +323,7 @@ Public Class frmMain
     Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
         tvwTreeView.Top = tlsToolStrip.Bottom + 15
-        tvwTreeView.Left = 240
+        tvwTreeView.Left = Label1.Right + 1
         ' For example, an 884 px client width gives a tree about 233 px wide.
         tvwTreeView.Width = ClientSize.Width / 3.8
         tvwTreeView.Height = ClientSize.Height - (tlsToolStrip.Height + mnuMain.Height) - 150

@@ -15,6 +15,7 @@ Public Class Jobs
                    Dim m = UI.Main()
                    Assert.Equal("Free DVD Burner|" & Today() & "|Ready|- Not selected yet -|- No disc -|frmWizard", UI.StartState)
                    Assert.Empty(New Control() {m.btnStop, m.lblPercent, m.lvwListView}.Where(Function(c) Not m.ClientRectangle.Contains(c.Bounds)).Select(Function(c) c.Name))
+                   Assert.Empty(New Control() {m.Label1, m.lblRecorder, m.lblCurDiscLabel, m.lblCurDisc}.Where(Function(c) c.Right > m.tvwTreeView.Left).Select(Function(c) c.Name))
                End Sub)
     End Sub
 
