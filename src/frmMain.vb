@@ -79,6 +79,8 @@ Public Class frmMain
             ' Each file is opened deny-write so it cannot change while the image is built from it.
             SHCreateStreamOnFile(Data.NodeFiles(I).strFilePath, StgmConstants.STGM_SHARE_DENY_WRITE, DataStream)
             FSDir.AddFile(My.Computer.FileSystem.GetName(Data.NodeFiles(I).strFilePath), DataStream)
+            ' The image holds the file stream now; it is closed when the image is released.
+            If Runtime.InteropServices.Marshal.IsComObject(DataStream) Then Runtime.InteropServices.Marshal.ReleaseComObject(DataStream)
             ' Stop returns 0, not failure. Callers check btnStop.Checked themselves.
             If (btnStop.Checked) Then Return 0
         Next I
@@ -145,9 +147,10 @@ Public Class frmMain
             DataStream = Nothing
             Return False
         Finally
-            ' Only the image builder is released. The result stream handed back in DataStream
-            ' stays in use for the burn.
+            ' The image builder and the format object are released. The result stream handed back
+            ' in DataStream stays in use for the burn.
             If Not FSImage Is Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(FSImage) Then Runtime.InteropServices.Marshal.ReleaseComObject(FSImage)
+            If Not DiscFormatData Is Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(DiscFormatData) Then Runtime.InteropServices.Marshal.ReleaseComObject(DiscFormatData)
         End Try
 
         Return True
@@ -523,7 +526,8 @@ Public Class frmMain
     End Sub
 
     Private Sub tvwTreeView_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvwTreeView.MouseClick
-        tvwTreeView.SelectedNode = tvwTreeView.GetNodeAt(e.X, e.Y)
+        ' A click beside the nodes keeps the selected folder.
+        tvwTreeView.SelectedNode = If(tvwTreeView.GetNodeAt(e.X, e.Y), tvwTreeView.SelectedNode)
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If (tvwTreeView.SelectedNode Is tvwTreeView.Tag) Then
                 mnuTV_Rename.Enabled = False : mnuTV_Remove.Enabled = False
@@ -742,7 +746,9 @@ CheckDisc:
                     ' re-read the free space for the gauge.
                     g_BurnData.WorkTask = TASK.PREPARE_FOR_NEW_BURN
                     g_BurnData.strMessage = String.Format("Burning data (Copy {0} of {1}) ...", uiCurStep + 1, g_uiNOCs)
-                    WorkerThread.ReportProgress(0)
+                    ' Each report carries its task, since the worker may change g_BurnData.WorkTask before
+                    ' the UI thread reads it.
+                    WorkerThread.ReportProgress(0, g_BurnData.WorkTask)
 
                     ' Must run before Write so the chosen speed applies to this copy.
                     SetSpeed(DiscFormatData)
@@ -774,12 +780,14 @@ CheckDisc:
                     Catch EXCPT As Runtime.InteropServices.COMException
                         MessageBox.Show("Error occurred while burning data." & vbNewLine & vbNewLine & EXCPT.Message, "Free DVD Burner", _
                                         MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        ' A failed or cancelled copy ends the burn, which is then reported as failed.
+                        Return
 
                     Finally
                         RemoveHandler CType(DiscFormatData, DiscFormat2Data_Event).Update, AddressOf Write_Update
                     End Try
 
-                    g_BurnData.WorkTask = TASK.ENDING_A_COPY : WorkerThread.ReportProgress(0)
+                    g_BurnData.WorkTask = TASK.ENDING_A_COPY : WorkerThread.ReportProgress(0, g_BurnData.WorkTask)
 
                     ' The eject and prompt happen only between copies. After the last copy,
                     ' ejecting is left to the checkbox in RunWorkerCompleted.
@@ -843,10 +851,10 @@ CheckDisc:
     End Sub
 
     Private Sub Erase_Update(<MarshalAs(UnmanagedType.IDispatch)> ByVal sender As Object, ByVal iElapsedSeconds As Integer, ByVal iEstimatedTotalSeconds As Integer)
-        ' Elapsed over estimated time. For example, 30 of 120 seconds gives 25.
-        Dim percentComplete As Integer = CType(CType(iElapsedSeconds, Double) / CType(iEstimatedTotalSeconds, Double) * 100, Integer)
+        ' Elapsed over estimated time, at most 100. For example, 30 of 120 seconds gives 25.
+        Dim percentComplete As Integer = CType(Math.Min(CType(iElapsedSeconds, Double) / Math.Max(iEstimatedTotalSeconds, 1) * 100, 100), Integer)
         g_BurnData.WorkTask = TASK.ERASING_DISC
-        WorkerThread.ReportProgress(percentComplete)
+        WorkerThread.ReportProgress(percentComplete, g_BurnData.WorkTask)
         Application.DoEvents()
     End Sub
 
@@ -865,13 +873,13 @@ CheckDisc:
         g_BurnData.lLastWrittenLBA = EventArgs.LastWrittenLba
         g_BurnData.lSectorCount = EventArgs.SectorCount
         g_BurnData.CurrentAction = EventArgs.CurrentAction
-        WorkerThread.ReportProgress(0)
+        WorkerThread.ReportProgress(0, g_BurnData.WorkTask)
         Application.DoEvents()
     End Sub
 
     Private Sub WorkerThread_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles WorkerThread.ProgressChanged
 
-        Select Case g_BurnData.WorkTask
+        Select Case e.UserState
             Case TASK.ERASING_DISC
                 SetProgress("Erasing disc...")
                 SetPercent(String.Format("{0} %", e.ProgressPercentage)) : SetProgressValue(e.ProgressPercentage)

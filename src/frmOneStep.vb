@@ -36,7 +36,7 @@ Public NotInheritable Class frmOneStep
             Case WZ_CHILD_FORM.WCF_SELDRIVE
                 If frmWz2SelectDrv.cmbDrives.SelectedIndex = -1 Then
                     MessageBox.Show("You have to select an optical recorder first.", "Free DVD Burner", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    Exit Select
+                    Exit Sub
                 End If
 
                 MDR2 = frmWz2SelectDrv.cmbDrives.SelectedItem
@@ -47,7 +47,7 @@ Public NotInheritable Class frmOneStep
                     MDFD2D.Recorder = MDR2
                     If Not MDFD2D.IsRecorderSupported(MDR2) Then
                         MessageBox.Show("Sorry, but this drive is not supported!", "Free DVD Burner", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                        Exit Select
+                        Exit Sub
                     End If
 
                     'check if media is blank: if not, it must be erasable and erasing used discs must be allowed
@@ -59,21 +59,24 @@ Public NotInheritable Class frmOneStep
                             If IsDiscErasable(MDFD2D.CurrentPhysicalMediaType) Then
                                 If Not g_bolEraseRW Then
                                     MessageBox.Show("The currently inserted media is not empty, and you chose not to erase used discs." & vbCrLf & "Please, insert an empty one.", "Free DVD Burner", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                                    Exit Select
+                                    Exit Sub
                                 End If
                             Else
                                 MessageBox.Show("The currently inserted media can not be written to." & vbCrLf & "Please, insert an empty one.", "Free DVD Burner", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                                Exit Select
+                                Exit Sub
                             End If
                         End If
                     Catch
                     End Try
 
                     ' Release the old recorder before the global points at the new one.
-                    If g_DiscRecorder IsNot Nothing Then
+                    If g_DiscRecorder IsNot Nothing AndAlso Marshal.IsComObject(g_DiscRecorder) Then
                         Marshal.ReleaseComObject(g_DiscRecorder)
                     End If
-                Catch
+                Catch err As Exception
+                    ' The drive can't be used, e.g. it is busy: it isn't taken.
+                    MessageBox.Show(err.Message, "Free DVD Burner", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Exit Sub
                 End Try
 
                 g_DiscRecorder = MDR2
@@ -82,10 +85,10 @@ Public NotInheritable Class frmOneStep
                 Try
                     ' Vendor and product are extras; if reading them throws, the label falls back
                     ' to the volume path alone.
-                    [Alias] = g_DiscRecorder.VolumePathNames(0)
+                    [Alias] = g_DiscRecorder.VolumePathNames.FirstOrDefault()
                     frmMain.lblRecorder.Text = String.Format("{0} [{1}, {2}]", [Alias], g_DiscRecorder.VendorId, g_DiscRecorder.ProductId)
                 Catch
-                    [Alias] = g_DiscRecorder.VolumePathNames(0)
+                    [Alias] = g_DiscRecorder.VolumePathNames.FirstOrDefault()
                     frmMain.lblRecorder.Text = [Alias]
                 End Try
 
@@ -96,6 +99,7 @@ Public NotInheritable Class frmOneStep
                 Catch
                     g_u64DiscSize = 0
                 End Try
+                If Marshal.IsComObject(MDFD2D) Then Marshal.ReleaseComObject(MDFD2D)
 
                 SomethingSelected()
 
@@ -118,7 +122,7 @@ Public NotInheritable Class frmOneStep
                 frmWz5Params.Dispose()
         End Select
 
-        ' Exit Select also reaches here, so the dialog closes after a rejected drive too.
+        ' A refused drive left by Exit Sub above, so the dialog stays open for another choice.
         Me.Close()
     End Sub
 End Class

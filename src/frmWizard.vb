@@ -83,10 +83,13 @@ Public NotInheritable Class frmWizard
                     End Try
 
                     ' Release the old recorder before the global points at the new one.
-                    If g_DiscRecorder IsNot Nothing Then
+                    If g_DiscRecorder IsNot Nothing AndAlso Marshal.IsComObject(g_DiscRecorder) Then
                         Marshal.ReleaseComObject(g_DiscRecorder)
                     End If
-                Catch
+                Catch err As Exception
+                    ' The drive can't be used, e.g. it is busy: it isn't taken.
+                    MessageBox.Show(err.Message, "Free DVD Burner", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Exit Sub
                 End Try
 
                 g_DiscRecorder = MDR2
@@ -95,10 +98,10 @@ Public NotInheritable Class frmWizard
                 Try
                     ' Vendor and product are extras; if reading them throws, the label falls back
                     ' to the volume path alone.
-                    [Alias] = g_DiscRecorder.VolumePathNames(0)
+                    [Alias] = g_DiscRecorder.VolumePathNames.FirstOrDefault()
                     frmMain.lblRecorder.Text = String.Format("{0} [{1}, {2}]", [Alias], g_DiscRecorder.VendorId, g_DiscRecorder.ProductId)
                 Catch
-                    [Alias] = g_DiscRecorder.VolumePathNames(0)
+                    [Alias] = g_DiscRecorder.VolumePathNames.FirstOrDefault()
                     frmMain.lblRecorder.Text = [Alias]
                 End Try
 
@@ -109,6 +112,7 @@ Public NotInheritable Class frmWizard
                 Catch
                     g_u64DiscSize = 0
                 End Try
+                If Marshal.IsComObject(MDFD2D) Then Marshal.ReleaseComObject(MDFD2D)
 
                 SomethingSelected()
 
@@ -124,7 +128,7 @@ Public NotInheritable Class frmWizard
                 frmWz2SelectDrv.Dispose()
 
             Case WZ_CHILD_FORM.WCF_ADDFILES
-                frmWz5Params.Show()
+                frmWz5Params.Show(Me)
                 frmWz4AddFiles.Dispose()
 
             Case WZ_CHILD_FORM.WCF_PARAMS
@@ -133,7 +137,7 @@ Public NotInheritable Class frmWizard
                 ' An indeterminate check box counts as UDF on.
                 g_bolUDF = IIf(frmWz5Params.chkUDF.CheckState = CheckState.Unchecked, False, True)
 
-                frmWz6Finish.Show()
+                frmWz6Finish.Show(Me)
                 frmWz5Params.Dispose()
         End Select
     End Sub

@@ -32,6 +32,7 @@ Public Class frmWz2SelectDrv
             System.Drawing.Drawing2D.LinearGradientMode.Vertical)
 
         G.FillRectangle(LGB, New Rectangle(0, 125, Me.ClientRectangle.Width, Me.ClientRectangle.Height - 125))
+        LGB.Dispose()
     End Sub
 
     Private Sub cmbDrives_Format(ByVal sender As Object, ByVal e As System.Windows.Forms.ListControlConvertEventArgs) Handles cmbDrives.Format

@@ -18,6 +18,7 @@ Public Class frmWz4AddFiles
         Dim g As Drawing.Graphics = e.Graphics
         Dim brush As New Drawing2D.LinearGradientBrush(New Rectangle(0, 125, Me.ClientRectangle.Width, Me.ClientRectangle.Height - 125), Color.White, SystemColors.ButtonFace, Drawing.Drawing2D.LinearGradientMode.Vertical)
         g.FillRectangle(brush, New Rectangle(0, 125, Me.ClientRectangle.Width, Me.ClientRectangle.Height - 125))
+        brush.Dispose()
     End Sub
 
     Private Sub btnAddFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddFiles.Click

@@ -14,5 +14,6 @@ Public Class frmWz6Finish
         ' The band starts at y = 125; at the 221-pixel client height it is 96 pixels tall.
         Dim brush As New Drawing2D.LinearGradientBrush(New Rectangle(0, 125, Me.ClientRectangle.Width, Me.ClientRectangle.Height - 125), Color.White, SystemColors.ButtonFace, Drawing.Drawing2D.LinearGradientMode.Vertical)
         g.FillRectangle(brush, New Rectangle(0, 125, Me.ClientRectangle.Width, Me.ClientRectangle.Height - 125))
+        brush.Dispose()
     End Sub
 End Class

@@ -247,6 +247,8 @@ Module modFunctions
         Gr.DrawArc(PenDarkGray, iX1, iY1 + iDepth, iWidth, iHeight, 0, 180)
         Gr.DrawLine(PenDarkGray, iX1, i3DBase, iX1, i3DBase + iDepth)
         Gr.DrawLine(PenDarkGray, iX1 + iWidth, i3DBase, iX1 + iWidth, i3DBase + iDepth)
+        OccupiedColor.Dispose() : ptColor3DSides.Dispose() : Color3DTop.Dispose() : ptColorSides.Dispose()
+        iptPath.Dispose() : i3DSides.Dispose()
     End Sub
     Function MediaTypeToString(ByVal MediaType As IMAPI_MEDIA_PHYSICAL_TYPE) As String
         Select Case MediaType
@@ -372,8 +374,8 @@ Module modFunctions
             ref_SizeOK = True : ref_CapacityOK = True : Exit Sub
         End If
         lngFileSize = FileLen(strFile)
-        'Check if the file size is too large
-        If lngFileSize = -1 Then ref_SizeOK = False : Exit Sub
+        'Check if the file size is too large: over 2 GB it is refused for its size alone, with no space warning
+        If lngFileSize > Integer.MaxValue Then ref_SizeOK = False : ref_CapacityOK = True : Exit Sub
         ref_SizeOK = True
         Dim u64MaxSize As UInt64 'Defaults to 700 MB when no disc size is known
         If CDec(g_u64DiscSize) = 0 Then

@@ -40,7 +40,18 @@ Public Class Jobs
 
     <Fact> Sub SelectDrive_ShowsTheRecorderAndTheDiscSpace()
         UI.Run(Sub()
-                   Dim m = UI.Fresh("sectors=51200")
+                   Dim m = UI.Fresh("sectors=51200", "used=10")
+                   ' A refused disc keeps the dialog open for another choice.
+                   Dim stayed As Boolean
+                   UI.OnDialog(Sub(f)
+                                   UI.Answer("OK")
+                                   UI.Press(f, "OK")
+                                   stayed = f.Visible AndAlso Not f.IsDisposed AndAlso f.DialogResult = DialogResult.None
+                                   UI.Press(f, "Cancel")
+                               End Sub)
+                   m.tsbSelDrive.PerformClick()
+                   Assert.True(stayed)
+                   File.AppendAllText(Path.Combine(UI.Recorders, "dvd", "drive.txt"), "used=0" & vbLf)
                    Assert.False(m.tsbAddFiles.Enabled)
                    UI.SelectDrive(m)
                    Assert.Equal(Path.Combine(UI.Recorders, "dvd") & " [Stand-in, dvd]", m.lblRecorder.Text)
@@ -131,7 +142,11 @@ Public Class Jobs
                    UI.AddFiles(m, {files(0), files(1)})
                    UI.AddFiles(m, {files(0)}, "OK")
                    UI.AddFiles(m, {files(3)}, "OK")
-                   Assert.Equal("The file is already added." & vbLf & "There is not enough space in the disc to add the file.", UI.Said())
+                   Using big = File.Create(Path.Combine(UI.Temp, "addfiles", "big.bin"))
+                       big.SetLength((2L << 30) + 1)
+                   End Using
+                   UI.AddFiles(m, {Path.Combine(UI.Temp, "addfiles", "big.bin")}, "OK")
+                   Assert.Equal("The file is already added." & vbLf & "There is not enough space in the disc to add the file." & vbLf & "Can not add the file because it is larger than 2 GB.", UI.Said())
                    Assert.Equal({"file0.bin 1000 Bytes", "file1.bin " & String.Format("{0:0.0} KB", 3000 / 1024)}, m.lvwListView.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text))
                End Sub)
     End Sub
@@ -187,6 +202,12 @@ Public Class Jobs
                    m.mnuTV_Remove.PerformClick()
                    Assert.Equal(0UL, g_u64ImageSize)
                    Assert.Equal(2, Root(m).Nodes.Count)
+                   ' A right-click beside the nodes keeps the selected folder, here the root that can't be renamed.
+                   m.tvwTreeView.SelectedNode = Root(m)
+                   GetType(Control).GetMethod("OnMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m.tvwTreeView, {New MouseEventArgs(MouseButtons.Right, 1, 5, m.tvwTreeView.ClientSize.Height - 5, 0)})
+                   m.mnuTV.Close()
+                   Assert.Same(Root(m), m.tvwTreeView.SelectedNode)
+                   Assert.False(m.mnuTV_Rename.Enabled)
                End Sub)
     End Sub
 
