@@ -122,7 +122,7 @@ Public NotInheritable Class frmOneStep
                 frmWz5Params.Dispose()
         End Select
 
-        ' A refused drive left by Exit Sub above, so the dialog stays open for another choice.
+        ' A refused drive leaves by Exit Sub above, so the dialog stays open for another choice.
         Me.Close()
     End Sub
 End Class
