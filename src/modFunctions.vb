@@ -38,8 +38,6 @@ Module modFunctions
     ''' whatever the current culture; the day has no leading zero.
     ''' </summary>
     Function GetTodayStr() As String
-        Dim localDateAndTime As Date
-        localDateAndTime = Date.Now
         Dim strDay As String
 
         Select Case Date.Today.Month
@@ -125,11 +123,11 @@ Module modFunctions
             If Not pDiscMaster Is Nothing AndAlso IsComObject(pDiscMaster) Then ReleaseComObject(pDiscMaster)
         End Try
     End Sub
-    Function ConvClose(ByVal iInt1 As Int32, ByVal iInt2 As Int32) As Int32
+    Function ConvClose(ByVal iDividend As Int32, ByVal iDivisor As Int32) As Int32
         ' Rounds halves up: 7 / 2 = 3.5 gives 4, 5 / 3 ≈ 1.67 gives 2, and 4 / 3 ≈ 1.33 gives 1.
-        ' iInt2 must not be zero.
-        Dim iRet = CInt(Fix(iInt1 / iInt2))
-        If iInt1 / iInt2 - iRet >= 0.5 Then iRet += 1I
+        ' iDivisor must not be zero.
+        Dim iRet = CInt(Fix(iDividend / iDivisor))
+        If iDividend / iDivisor - iRet >= 0.5 Then iRet += 1I
         Return iRet
     End Function
     ''' <summary>
@@ -137,61 +135,61 @@ Module modFunctions
     ''' / 75 = 20 and returns "20x (3000 KB/s)", since each sector counts as 2048 bytes.
     ''' </summary>
     Function ConvertSctPerScnToSpeedX(ByVal strSPS As String, ByVal CurMedia As IMAPI_MEDIA_PHYSICAL_TYPE) As String
-        Dim iST As Int32 = 0
+        Dim iSpeedX As Int32 = 0
 
         Select Case CurMedia
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_BDR
-                iST = ConvClose(CInt(strSPS), 2195) '2x=4390
+                iSpeedX = ConvClose(CInt(strSPS), 2195) '2x=4390
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_BDRE
-                iST = ConvClose(CInt(strSPS), 2195) '2x=4390
+                iSpeedX = ConvClose(CInt(strSPS), 2195) '2x=4390
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_BDROM
-                iST = ConvClose(CInt(strSPS), 2195) '2x=4390
+                iSpeedX = ConvClose(CInt(strSPS), 2195) '2x=4390
 
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_CDR
-                iST = ConvClose(CInt(strSPS), 75)
+                iSpeedX = ConvClose(CInt(strSPS), 75)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_CDROM
-                iST = ConvClose(CInt(strSPS), 75)
+                iSpeedX = ConvClose(CInt(strSPS), 75)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_CDRW
-                iST = ConvClose(CInt(strSPS), 75)
+                iSpeedX = ConvClose(CInt(strSPS), 75)
 
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDDASHR
-                iST = ConvClose(CInt(strSPS), 680)
+                iSpeedX = ConvClose(CInt(strSPS), 680)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDDASHR_DUALLAYER
-                iST = ConvClose(CInt(strSPS), 680)
+                iSpeedX = ConvClose(CInt(strSPS), 680)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDDASHRW
-                iST = ConvClose(CInt(strSPS), 680)
+                iSpeedX = ConvClose(CInt(strSPS), 680)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDPLUSR
-                iST = ConvClose(CInt(strSPS), 680)
+                iSpeedX = ConvClose(CInt(strSPS), 680)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDPLUSR_DUALLAYER
-                iST = ConvClose(CInt(strSPS), 680)
+                iSpeedX = ConvClose(CInt(strSPS), 680)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDPLUSRW
-                iST = ConvClose(CInt(strSPS), 680)
+                iSpeedX = ConvClose(CInt(strSPS), 680)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDPLUSRW_DUALLAYER
-                iST = ConvClose(CInt(strSPS), 680)
+                iSpeedX = ConvClose(CInt(strSPS), 680)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDRAM
-                iST = ConvClose(CInt(strSPS), 680)
+                iSpeedX = ConvClose(CInt(strSPS), 680)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_DVDROM
-                iST = ConvClose(CInt(strSPS), 680)
+                iSpeedX = ConvClose(CInt(strSPS), 680)
 
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_HDDVDR
-                iST = ConvClose(CInt(strSPS), 4568)
+                iSpeedX = ConvClose(CInt(strSPS), 4568)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_HDDVDRAM
-                iST = ConvClose(CInt(strSPS), 4568)
+                iSpeedX = ConvClose(CInt(strSPS), 4568)
             Case IMAPI_MEDIA_PHYSICAL_TYPE.IMAPI_MEDIA_TYPE_HDDVDROM
-                iST = ConvClose(CInt(strSPS), 4568)
+                iSpeedX = ConvClose(CInt(strSPS), 4568)
             Case Else
-                iST = 0
+                iSpeedX = 0
         End Select
         ' Media types not listed, and rates that round to 0x, get only the KB/s figure; e.g. "30"
         ' on a DVD gives "60 KB/s".
-        If iST > 0 Then
-            Return CStr(iST) & "x (" & CStr(Fix(CInt(strSPS) * 2048 / 1024)) & " KB/s)"
+        If iSpeedX > 0 Then
+            Return CStr(iSpeedX) & "x (" & CStr(Fix(CInt(strSPS) * 2048 / 1024)) & " KB/s)"
         Else
             Return CStr(Fix(CInt(strSPS) * 2048 / 1024)) & " KB/s" 'Else return the speed in KB/s
         End If
     End Function
     Sub DrawDiscPercentage(ByRef Gr As Graphics, ByVal cX As Int32, ByVal iY As Int32, ByVal fPercent As Single)
-        Dim PenDarkGray As Pen = Pens.Black
+        Dim PenBlack As Pen = Pens.Black
         Dim iptPath, i3DSides As New GraphicsPath
         Dim iOccupiedColor As Color = Color.FromArgb(153, 217, 234)
         Dim i3DSidesColor As Color = Color.FromArgb(44, 177, 211)
@@ -201,7 +199,7 @@ Module modFunctions
         Dim ptColor3DSides As New SolidBrush(i3DSidesColor)
         Dim Color3DTop As New SolidBrush(i3DTopColor)
         Dim ptColorSides As New SolidBrush(iSidesColor)
-        Dim dPercent As Single
+        Dim fSweepAngle As Single
         Dim iX1 As Int32 = 15
         Dim iY1 As Int32 = iY
         ' 15 pixels of margin on each side, so a 300-pixel area gives a disc 270 pixels wide.
@@ -216,12 +214,12 @@ Module modFunctions
         If fPercent > 100 Then fPercent = 100
         ' Percent becomes a sweep angle, e.g. 25% gives 90°. Values above 100 are clipped so the
         ' pie never exceeds a full turn.
-        dPercent = CSng(fPercent / 100 * 360)
+        fSweepAngle = CSng(fPercent / 100 * 360)
 
         ' Later fills paint over earlier ones, so the order matters: top, filled pie, side band,
         ' filled part of the band, then the borders over everything.
         Gr.FillEllipse(Color3DTop, iX1, iY1, iWidth, iHeight) 'Draw the 3D top part of the disc
-        Gr.FillPie(OccupiedColor, iX1, iY1, iWidth, iHeight, 0, dPercent) 'Draw the occupied percentage on top
+        Gr.FillPie(OccupiedColor, iX1, iY1, iWidth, iHeight, 0, fSweepAngle) 'Draw the occupied percentage on top
         iptPath.AddArc(iX1, iY1, iWidth, iHeight, 0, 180)
         ' The arc runs from 0° at the right edge to 180° at the left edge. Reversing it makes the
         ' path end at the right edge, where the next line starts, so the outline of the front band
@@ -232,21 +230,21 @@ Module modFunctions
         iptPath.CloseFigure()
         ' The front band spans 0° to 180°. Once the fill reaches 180° the whole band is filled;
         ' otherwise it is drawn gray and only the filled part is painted over below.
-        Gr.FillPath(IIf(dPercent < 180, ptColorSides, ptColor3DSides), iptPath)
-        If dPercent < 180 Then
+        Gr.FillPath(IIf(fSweepAngle < 180, ptColorSides, ptColor3DSides), iptPath)
+        If fSweepAngle < 180 Then
             ' The partial band has the same shape as the full one, but only up to the fill angle.
-            i3DSides.AddArc(iX1, iY1, iWidth, iHeight, 0, dPercent)
+            i3DSides.AddArc(iX1, iY1, iWidth, iHeight, 0, fSweepAngle)
             i3DSides.Reverse()
             i3DSides.AddLine(iX1 + iWidth, i3DBase, iX1 + iWidth, i3DBase + iDepth)
-            i3DSides.AddArc(iX1, iY1 + iDepth, iWidth, iHeight, 0, dPercent)
+            i3DSides.AddArc(iX1, iY1 + iDepth, iWidth, iHeight, 0, fSweepAngle)
             i3DSides.CloseFigure()
             Gr.FillPath(ptColor3DSides, i3DSides)
         End If
         'Draw the borders
-        Gr.DrawEllipse(PenDarkGray, iX1, iY1, iWidth, iHeight)
-        Gr.DrawArc(PenDarkGray, iX1, iY1 + iDepth, iWidth, iHeight, 0, 180)
-        Gr.DrawLine(PenDarkGray, iX1, i3DBase, iX1, i3DBase + iDepth)
-        Gr.DrawLine(PenDarkGray, iX1 + iWidth, i3DBase, iX1 + iWidth, i3DBase + iDepth)
+        Gr.DrawEllipse(PenBlack, iX1, iY1, iWidth, iHeight)
+        Gr.DrawArc(PenBlack, iX1, iY1 + iDepth, iWidth, iHeight, 0, 180)
+        Gr.DrawLine(PenBlack, iX1, i3DBase, iX1, i3DBase + iDepth)
+        Gr.DrawLine(PenBlack, iX1 + iWidth, i3DBase, iX1 + iWidth, i3DBase + iDepth)
         OccupiedColor.Dispose() : ptColor3DSides.Dispose() : Color3DTop.Dispose() : ptColorSides.Dispose()
         iptPath.Dispose() : i3DSides.Dispose()
     End Sub
@@ -466,8 +464,8 @@ DoFakeIcon:
     End Sub
 
     Sub FS_AddFolder(ByRef Node As TreeNode, ByVal strFolder As String, ByRef ref_SizeOK As Boolean, ByRef ref_CapacityOK As Boolean)
-        Dim lngFolders As Int64
-        Dim fDirs As ObjectModel.ReadOnlyCollection(Of String) = Nothing
+        Dim lngEntries As Int64
+        Dim colEntries As ObjectModel.ReadOnlyCollection(Of String) = Nothing
         Dim i As Int64
         Dim bSizeOK, bCapacityOK As Boolean
         Dim bItemSizeOK, bItemCapacityOK As Boolean
@@ -486,16 +484,16 @@ DoFakeIcon:
         Application.DoEvents()
         'Add files
         Try
-            ' If the folder can't be read, lngFolders stays 0 and its files are skipped without a
+            ' If the folder can't be read, lngEntries stays 0 and its files are skipped without a
             ' message.
-            lngFolders = My.Computer.FileSystem.GetFiles(strFolder).Count
-            fDirs = My.Computer.FileSystem.GetFiles(strFolder)
+            lngEntries = My.Computer.FileSystem.GetFiles(strFolder).Count
+            colEntries = My.Computer.FileSystem.GetFiles(strFolder)
         Catch
         End Try
-        If lngFolders > 0 Then
-            For i = 0 To lngFolders - 1
-                SetStatusStripStatus("Adding file: " & fDirs.Item(CInt(i)), False)
-                FS_AddFile(newNode, fDirs.Item(CInt(i)), bItemSizeOK, bItemCapacityOK)
+        If lngEntries > 0 Then
+            For i = 0 To lngEntries - 1
+                SetStatusStripStatus("Adding file: " & colEntries.Item(CInt(i)), False)
+                FS_AddFile(newNode, colEntries.Item(CInt(i)), bItemSizeOK, bItemCapacityOK)
                 If bItemSizeOK = False Then bSizeOK = False
                 If bItemCapacityOK = False Then bCapacityOK = False
                 Application.DoEvents()
@@ -510,13 +508,13 @@ DoFakeIcon:
         End If
         'Add subfolders
         Try
-            lngFolders = My.Computer.FileSystem.GetDirectories(strFolder).Count
-            fDirs = My.Computer.FileSystem.GetDirectories(strFolder)
+            lngEntries = My.Computer.FileSystem.GetDirectories(strFolder).Count
+            colEntries = My.Computer.FileSystem.GetDirectories(strFolder)
         Catch
         End Try
-        If lngFolders > 0 Then
-            For i = 0 To lngFolders - 1
-                FS_AddFolder(newNode, fDirs.Item(CInt(i)), bItemSizeOK, bItemCapacityOK)
+        If lngEntries > 0 Then
+            For i = 0 To lngEntries - 1
+                FS_AddFolder(newNode, colEntries.Item(CInt(i)), bItemSizeOK, bItemCapacityOK)
                 If bItemSizeOK = False Then bSizeOK = False
                 If bItemCapacityOK = False Then bCapacityOK = False
                 Application.DoEvents()
@@ -542,13 +540,13 @@ DoFakeIcon:
         Return lngSize
     End Function
     Sub DeleteNode(ByRef Node As TreeNode)
-        Dim sup As TreeNode
-        sup = Node.FirstNode
+        Dim ChildNode As TreeNode
+        ChildNode = Node.FirstNode
         ' Children are deleted first so their file sizes leave g_u64ImageSize as well. FirstNode
         ' is read again after each removal because the collection shrinks.
-        Do Until sup Is Nothing
-            DeleteNode(sup)
-            sup = Node.FirstNode
+        Do Until ChildNode Is Nothing
+            DeleteNode(ChildNode)
+            ChildNode = Node.FirstNode
         Loop
         Dim lSize As Int64
         lSize = CalculateNodeDirectFilesSizes(Node)
@@ -563,22 +561,22 @@ DoFakeIcon:
         SomethingSelected()
     End Sub
     Sub DeleteAllNodes()
-        Dim sup As TreeNode
+        Dim ChildNode As TreeNode
         ' The root node is kept in the tree view's Tag. It is never removed; only its children and
         ' its own files are cleared.
-        Dim supRoot As TreeNode = CType(frmMain.tvwTreeView.Tag, TreeNode)
-        sup = supRoot.FirstNode
-        Do Until sup Is Nothing
-            DeleteNode(sup)
-            sup = supRoot.FirstNode
+        Dim RootNode As TreeNode = CType(frmMain.tvwTreeView.Tag, TreeNode)
+        ChildNode = RootNode.FirstNode
+        Do Until ChildNode Is Nothing
+            DeleteNode(ChildNode)
+            ChildNode = RootNode.FirstNode
         Loop
         Dim lSize As Int64
-        lSize = CalculateNodeDirectFilesSizes(supRoot)
-        Dim nd As NODEDATA = CType(supRoot.Tag, NODEDATA)
+        lSize = CalculateNodeDirectFilesSizes(RootNode)
+        Dim nd As NODEDATA = CType(RootNode.Tag, NODEDATA)
         ' A one-slot array with a count of 0 is the same empty state that TV_AddNode creates.
         nd.NodeFiles = New NDFILES(0) {}
         nd.uCount = 0
-        supRoot.Tag = nd
+        RootNode.Tag = nd
         g_u64ImageSize -= lSize
         frmMain.Invalidate()
 
@@ -594,11 +592,11 @@ DoFakeIcon:
         frmMain.OpenFileDlg.Title = "Select a file or multiple files to add"
         frmMain.OpenFileDlg.Multiselect = True
         Dim bItemSizeOK, bItemCapacityOK As Boolean
-        Dim bolDlgResult As DialogResult
+        Dim DlgResult As DialogResult
 
-        bolDlgResult = frmMain.OpenFileDlg.ShowDialog(frmOwner)
+        DlgResult = frmMain.OpenFileDlg.ShowDialog(frmOwner)
 
-        If bolDlgResult = Windows.Forms.DialogResult.Cancel Then
+        If DlgResult = Windows.Forms.DialogResult.Cancel Then
             Exit Sub
         Else
             frmBusy.Show(frmOwner)
@@ -658,12 +656,12 @@ DoFakeIcon:
     Sub AddFolder(ByVal frmOwner As IWin32Window)
         Dim bSizeOK As Boolean = True : Dim bCapacityOK As Boolean = True
         Dim bItemSizeOK, bItemCapacityOK As Boolean
-        Dim bolDlgResult As DialogResult
+        Dim DlgResult As DialogResult
 
         frmMain.OpenFolderDlg.Description = "Select a folder to add"
-        bolDlgResult = frmMain.OpenFolderDlg.ShowDialog(frmOwner)
+        DlgResult = frmMain.OpenFolderDlg.ShowDialog(frmOwner)
 
-        If bolDlgResult = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If DlgResult = Windows.Forms.DialogResult.Cancel Then Exit Sub
         frmBusy.Show(frmOwner)
         ' FS_AddFolder repeats this check and adds nothing for a duplicate, so this check only
         ' decides whether the notice is shown.
