@@ -808,7 +808,7 @@ CheckDisc:
 
             ' The COM error code becomes the result. It is nonzero, so it is reported as a
             ' failure.
-            e.Result = CType(Excpt, Runtime.InteropServices.COMException).ErrorCode
+            e.Result = Excpt.ErrorCode
         Finally
             ' The image stream is fully released after the burn, so every burn has to build a
             ' fresh image through CreateISO.
@@ -852,7 +852,7 @@ CheckDisc:
 
     Private Sub Erase_Update(<MarshalAs(UnmanagedType.IDispatch)> ByVal sender As Object, ByVal iElapsedSeconds As Integer, ByVal iEstimatedTotalSeconds As Integer)
         ' Elapsed over estimated time, at most 100. For example, 30 of 120 seconds gives 25.
-        Dim percentComplete As Integer = CType(Math.Min(CType(iElapsedSeconds, Double) / Math.Max(iEstimatedTotalSeconds, 1) * 100, 100), Integer)
+        Dim percentComplete As Integer = CType(Math.Min(iElapsedSeconds / Math.Max(iEstimatedTotalSeconds, 1) * 100, 100), Integer)
         g_BurnData.WorkTask = TASK.ERASING_DISC
         WorkerThread.ReportProgress(percentComplete, g_BurnData.WorkTask)
         Application.DoEvents()
